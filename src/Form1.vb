@@ -224,7 +224,7 @@ Public Class Form1
     Private Sub btndevamsizlikal_Click(sender As Object, e As EventArgs) Handles btndevamsizlikal.Click
 
 
-        If Mid(WebBrowser1.Url.ToString, 1, 46) = "http://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Or Mid(WebBrowser1.Url.ToString, 2, 46) = "ttp://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Then
+        If Mid(WebBrowser1.Url.ToString, 1, 49) = "http://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Or Mid(WebBrowser1.Url.ToString, 2, 48) = "ttp://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Then
             okulno = ""
             adi = ""
             soyadi = ""
@@ -384,7 +384,7 @@ Public Class Form1
     End Sub
 
     Private Sub btnozurluyap_Click(sender As Object, e As EventArgs) Handles btnozurluyap.Click
-        If Mid(WebBrowser1.Url.ToString, 1, 46) = "http://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Or Mid(WebBrowser1.Url.ToString, 2, 46) = "ttp://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Then
+        If Mid(WebBrowser1.Url.ToString, 1, 49) = "http://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Or Mid(WebBrowser1.Url.ToString, 2, 48) = "ttp://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Then
             If dgliste.RowCount = 0 Then
                 Exit Sub
             End If
@@ -407,7 +407,7 @@ Public Class Form1
                 MsgBox("Hiçbir satır seçilmedi. Özürsüz devamsız yapmak istediğiniz satırları işaretleyip hesap yapınız.", MsgBoxStyle.Critical, "Eokul Özürsüz Devamsızlık Yaptır")
                 Exit Sub
             End If
-            If MsgBox(" tane satır seçili. Bu satırları özürsüz devamsız olarak yapmak istediğinizden eminmisiniz?", MsgBoxStyle.YesNo, "Eokul Özürsüz Devamsızlık") = MsgBoxResult.Yes Then
+            If MsgBox(topsec & " tane satır seçili. Bu satırları özürsüz devamsız olarak yapmak istediğinizden eminmisiniz?", MsgBoxStyle.YesNo, "Eokul Özürsüz Devamsızlık") = MsgBoxResult.Yes Then
                 For i = 0 To dgliste.RowCount - 1
                     If dgliste.Rows(i).Cells(3).Value = True Then
                         completed = False
@@ -479,7 +479,7 @@ Public Class Form1
     End Sub
 
     Private Sub btnozurlubak_Click(sender As Object, e As EventArgs) Handles btnozurlubak.Click
-        If Mid(WebBrowser1.Url.ToString, 1, 46) = "http://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Or Mid(WebBrowser1.Url.ToString, 2, 46) = "ttp://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Then
+        If Mid(WebBrowser1.Url.ToString, 1, 49) = "http://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Or Mid(WebBrowser1.Url.ToString, 2, 48) = "ttp://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Then
             WebBrowser1.Navigate("http://www.e-okul.meb.gov.tr/iov/iovbs/addon/hesaplamalar/ozur_durumu_rtf.aspx")
         End If
     End Sub
@@ -492,7 +492,7 @@ Public Class Form1
     End Sub
 
     Private Sub btndilekceolustur_Click(sender As Object, e As EventArgs) Handles btndilekceolustur.Click
-        If Mid(WebBrowser1.Url.ToString, 1, 46) = "http://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Or Mid(WebBrowser1.Url.ToString, 2, 46) = "ttp://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Then
+        If Mid(WebBrowser1.Url.ToString, 1, 49) = "http://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Or Mid(WebBrowser1.Url.ToString, 2, 48) = "ttp://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx" Then
             If dgliste.RowCount = 0 Then
                 Exit Sub
             End If
@@ -530,7 +530,9 @@ Public Class Form1
             dgsatirno = 0
             Me.PrintPreviewDialog1.Document = Me.PrintDocument1
             PrintDialog1.Document = PrintDocument1
-            CType(PrintPreviewDialog1.Controls(1), ToolStrip).Items.Add(PDB)
+            Dim arac = PrintPreviewDialog1.Controls.OfType(Of ToolStrip)().FirstOrDefault()
+            If arac Is Nothing Then arac = New ToolStrip : PrintPreviewDialog1.Controls.Add(arac)
+            arac.Items.Add(PDB)
             PrintPreviewDialog1.Width = My.Computer.Screen.Bounds.Width
             PrintPreviewDialog1.Height = My.Computer.Screen.Bounds.Height
             PrintPreviewDialog1.PrintPreviewControl.Zoom = 1
