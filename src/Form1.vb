@@ -487,6 +487,7 @@ Public Class Form1
     Private Sub PDB_Click1(sender As Object, e As EventArgs) Handles PDB.Click
         If DialogResult.OK = PrintDialog1.ShowDialog() Then
             PrintDocument1.DocumentName = okulno & " " & adi & " " & soyadi & "- Dilekçe"
+            PrintDocument1.PrintController = New Printing.StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub

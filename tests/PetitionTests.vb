@@ -3,8 +3,7 @@ Imports System.IO
 ' Jobs 8 and 9: the petition for the ticked days, its preview and its print on the default printer (cups-pdf).
 Public Class PetitionTests
     Private Shared Function Ticked() As Form1
-        Dim f = Ui.OnStudentPage()
-        Ui.Click(f.btndevamsizlikal)
+        Dim f = Ui.Listed()
         Ui.ClickRow(f, 0)
         Ui.ClickRow(f, 2)
         Return f

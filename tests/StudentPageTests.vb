@@ -1,11 +1,5 @@
 ' Jobs 6, 7, 10 and 11 on the stand-in school site's student, behind the licence check.
 Public Class StudentPageTests
-    Private Shared Function Listed() As Form1
-        Dim f = Ui.OnStudentPage()
-        Ui.Click(f.btndevamsizlikal)
-        Return f
-    End Function
-
     Private Shared Function Dates(f As Form1) As List(Of String)
         Return f.dgliste.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value)).ToList()
     End Function
@@ -57,7 +51,8 @@ Public Class StudentPageTests
                        Assert.StartsWith("Eokul Özürsüz Devamsızlık|2 tane satır seçili.", d.Seen(0))
                        Assert.StartsWith("Eokul Özürsüz Devamsızlık Yap|Seçilen günlerin", d.Seen(1))
                    End Using
-                   ' The program lists again through PerformClick, which a form that is not shown ignores.
+                   ' The program's own new list finds the pane on the excuse page and does nothing: the clerk lists again.
+                   Ui.OnStudentPage(f)
                    Ui.Click(f.btndevamsizlikal)
                    Assert.Equal(12, f.dgliste.RowCount)
                    Assert.DoesNotContain("01.10.2026", Dates(f))
@@ -94,6 +89,7 @@ Public Class StudentPageTests
                        Assert.All(d.Seen, Sub(s) Assert.StartsWith("Eokul Özürsüz Devamsızlık|Sayfadaki öğrenci ile eski öğrenci aynı değil.", s))
                    End Using
                    Assert.False(f.btnozurluyap.Enabled)
+                   Ui.OnStudentPage(f)
                    Ui.Click(f.btndevamsizlikal)
                    Assert.Equal(14, f.dgliste.RowCount)
                End Sub)

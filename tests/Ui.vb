@@ -4,6 +4,9 @@ Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Threading
 
+' The tests share one UI thread, one port and the program's default forms: one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ' Runs every test on one UI thread, with the stand-in server of stubs/ behind http_proxy, and answers modal windows.
 Friend Module Ui
     Public Const Port = 18642
@@ -13,6 +16,8 @@ Friend Module Ui
     Sub New()
         Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & Port)
         Environment.SetEnvironmentVariable("MONO_BROWSER_ENGINE", "webkit")
+        ' The program reads yukle.js beside its executable, which here is the test host.
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "yukle.js"), Path.Combine(Application.StartupPath, "yukle.js"), True)
         Dim t As New Thread(Sub()
                                 For Each a In work.GetConsumingEnumerable()
                                     a()
@@ -22,13 +27,13 @@ Friend Module Ui
         t.Start()
     End Sub
 
-    ' Runs body on the UI thread, with a fresh server unless told not to, then closes every form it left.
+    ' Runs body on the UI thread, with a fresh server unless told not to, then closes every form it left, shown or not.
     Sub Run(body As Action, Optional withServer As Boolean = True)
-        Dim server = If(withServer, Process.Start(New ProcessStartInfo("mono", """" & AppDomain.CurrentDomain.BaseDirectory & "Server.exe"" " & Port) With {.UseShellExecute = False}), Nothing)
+        Dim server = If(withServer, Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Server.exe") & """ " & Port) With {.UseShellExecute = False}), Nothing)
         Dim failure As Exception = Nothing, done As New ManualResetEventSlim
         Try
             Do While withServer AndAlso Not Listening()
-                Thread.Sleep(100)
+                If server.WaitForExit(100) Then Throw New InvalidOperationException("the stand-in server did not start")
             Loop
             work.Add(Sub()
                          Try
@@ -40,6 +45,7 @@ Friend Module Ui
                          For Each f In Application.OpenForms.Cast(Of Form)().ToList()
                              f.Dispose()
                          Next
+                         My.MyProject.Forms.Form1 = Nothing
                          done.Set()
                      End Sub)
             If Not done.Wait(TimeSpan.FromMinutes(2)) Then failure = New TimeoutException("the UI thread hangs")
@@ -60,11 +66,17 @@ Friend Module Ui
     End Function
 
     ' The program's Form1 behind the licence check: made but not shown, so its Load does not run; its pane on the student page.
-    Function OnStudentPage() As Form1
-        Dim f = My.MyProject.Forms.Form1
-        f.bolgesel()
+    Function OnStudentPage(Optional f As Form1 = Nothing) As Form1
+        If f Is Nothing Then f = My.MyProject.Forms.Form1 : f.bolgesel()
         Go(f, "http://www.e-okul.meb.gov.tr/iov/iovbs/iovbs.aspx")
         Return f
+    End Function
+
+    ' The student's absences listed; listing leaves the pane on the excuse page, so the clerk goes back to the student page.
+    Function Listed() As Form1
+        Dim f = OnStudentPage()
+        Click(f.btndevamsizlikal)
+        Return OnStudentPage(f)
     End Function
 
     Sub Go(f As Form1, url As String)
@@ -113,7 +125,13 @@ Friend Class Dialogs
         handled.Add(f)
         Dim text = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         Seen.Add(f.Text & "|" & If(text Is Nothing, "", text.GetValue(f)))
-        answers.Dequeue()(f)
+        ' Answered from the message loop, not from this tick, so that the timer goes on ticking while a nested window is open,
+        ' and once the window is drawn, as a person sees it (a print preview makes its pages when it is first drawn).
+        Dim answer = answers.Dequeue()
+        f.BeginInvoke(Sub()
+                          f.Refresh()
+                          answer(f)
+                      End Sub)
     End Sub
 
     ' Presses the button or tool strip button of that text.
