@@ -12,6 +12,7 @@ if [ -n "$need" ]; then
   DEBIAN_FRONTEND=noninteractive apt-get install -y $need
 fi
 pgrep -x cupsd >/dev/null || cupsd
+until lpstat -r 2>/dev/null | grep -q "is running"; do sleep 0.2; done
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
 lpadmin -d PDF
 dotnet build tests/tests.vbproj
