@@ -53,7 +53,8 @@ Public Class Win32_Processor
                 Next
                 id = CULng(edx) << 32 Or CULng(eax)
             ElseIf f.ContainsKey("CPU implementer") Then
-                id = CULng(CLng(f("CPU implementer")) << 24 Or CLng(f("CPU variant")) << 20 Or CLng(Val(f("CPU architecture")) And 15) << 16 Or CLng(f("CPU part")) << 4 Or CLng(f("CPU revision")))
+                Dim hex = Function(k As String) Convert.ToInt64(f(k), 16)
+                id = CULng(hex("CPU implementer") << 24 Or hex("CPU variant") << 20 Or (CLng(Val(f("CPU architecture"))) And 15) << 16 Or hex("CPU part") << 4 Or CLng(Val(f("CPU revision"))))
             Else
                 Continue For
             End If
