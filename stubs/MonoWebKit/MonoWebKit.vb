@@ -486,29 +486,7 @@ Namespace Mono.WebKit
             End Get
         End Property
         Public Property Title As String Implements IDocument.Title
-            Get
-                Dim t = P.D.DocumentNode.Descendants("title").FirstOrDefault()
-                Return If(t Is Nothing, "", Page.Text(t).Trim())
-            End Get
-            Set(v As String)
-            End Set
-        End Property
-        Public ReadOnly Property Forms As IElementCollection Implements IDocument.Forms
-            Get
-                Return ByTag("form")
-            End Get
-        End Property
-        Public ReadOnly Property Images As IElementCollection Implements IDocument.Images
-            Get
-                Return ByTag("img")
-            End Get
-        End Property
-        Public ReadOnly Property Links As IElementCollection Implements IDocument.Links
-            Get
-                Return ByTag("a")
-            End Get
-        End Property
-        Public ReadOnly Property Anchors As IElementCollection Implements IDocument.Anchors, IDocument.Applets
+        Public ReadOnly Property Anchors As IElementCollection Implements IDocument.Anchors, IDocument.Applets, IDocument.Forms, IDocument.Images, IDocument.Links
         Public Property Colors As String Implements IDocument.ActiveLinkColor, IDocument.Background, IDocument.BackColor,
             IDocument.ForeColor, IDocument.LinkColor, IDocument.VisitedLinkColor, IDocument.Charset, IDocument.Cookie
         Public ReadOnly Property Domain As String = "" Implements IDocument.Domain
