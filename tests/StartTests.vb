@@ -8,6 +8,12 @@ Public Class StartTests
         Return f
     End Function
 
+    Private Shared Function LicenceScreen() As frmlisans
+        File.Delete(KeyFile)
+        Start()
+        Return Application.OpenForms.OfType(Of frmlisans)().Single()
+    End Function
+
     <Fact>
     Public Sub RefusedLicenceShowsContactScreenAndLoadEnds()
         Ui.Run(Sub()
@@ -28,9 +34,7 @@ Public Class StartTests
     <Fact>
     Public Sub UnreachableServerShowsLicenceScreen()
         Ui.Run(Sub()
-                   File.Delete(KeyFile)
-                   Dim f = Start()
-                   Dim lisans = Application.OpenForms.OfType(Of frmlisans)().Single()
+                   Dim lisans = LicenceScreen(), f = My.MyProject.Forms.Form1
                    Assert.True(lisans.Visible)
                    Assert.Equal(f.txturunkimlik.Text, lisans.txturunkimlik.Text)
                    Assert.False(f.Enabled)
@@ -41,9 +45,7 @@ Public Class StartTests
     <Fact>
     Public Sub TypedKeyDoesNotEnableForm1()
         Ui.Run(Sub()
-                   File.Delete(KeyFile)
-                   Dim f = Start()
-                   Dim lisans = Application.OpenForms.OfType(Of frmlisans)().Single()
+                   Dim lisans = LicenceScreen(), f = My.MyProject.Forms.Form1
                    lisans.txtlisans.Text = "0123456789ABCDEF0123456789ABCDEF"
                    Using New Dialogs(Dialogs.Press("OK"))
                        Try

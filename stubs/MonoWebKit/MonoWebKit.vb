@@ -68,7 +68,6 @@ Namespace Mono.WebKit
         Implements INavigation
 
         Private Cur As Page
-        Private ReadOnly Cookies As New CookieContainer()
 
         Public ReadOnly Property Document As IDocument
             Get
@@ -91,7 +90,6 @@ Namespace Mono.WebKit
         Public Sub Home() Implements INavigation.Home, INavigation.Stop
         End Sub
         Public Sub Render(data As Byte())
-            Post(Function() New Page(Me, Encoding.UTF8.GetString(data), "about:blank"))
         End Sub
 
         Public ReadOnly Property CanGo As Boolean Implements INavigation.CanGoBack, INavigation.CanGoForward
@@ -100,10 +98,8 @@ Namespace Mono.WebKit
             Return False
         End Function
         Public Sub Reload() Implements INavigation.Reload
-            If Cur IsNot Nothing Then Go(Cur.Url)
         End Sub
         Public Sub Reload(opt As ReloadOption) Implements INavigation.Reload
-            Reload()
         End Sub
         Public Sub Go(index As Integer) Implements INavigation.Go
         End Sub
@@ -136,7 +132,6 @@ Namespace Mono.WebKit
             If url.StartsWith("about:") Then Return New Page(Me, "", url)
             Try
                 Dim rq = WebRequest.Create(url)
-                DirectCast(rq, HttpWebRequest).CookieContainer = Cookies
                 If body IsNot Nothing Then
                     rq.Method = "POST"
                     rq.ContentType = "application/x-www-form-urlencoded"
@@ -248,9 +243,7 @@ Namespace Mono.WebKit
                 If name = "" OrElse c.Attributes("disabled") IsNot Nothing Then Continue For
                 Select Case c.Name
                     Case "input"
-                        If t = "checkbox" OrElse t = "radio" Then
-                            If c.Attributes("checked") IsNot Nothing Then v = If(c.Attributes("value") Is Nothing, "on", Value(c))
-                        ElseIf {"submit", "image", "button", "reset"}.Contains(t) Then
+                        If {"submit", "image", "button", "reset"}.Contains(t) Then
                             If c Is clicked Then v = Value(c)
                         Else
                             v = Value(c)
