@@ -76,7 +76,7 @@ Public Class Form1
         Dim major, version As Integer
 
         For Each queryObj As ManagementObject In searcher.Get()
-            ScreenSize = queryObj.Properties.Item("CurrentHorizontalResolution").Value.ToString() & "x"
+            ScreenSize = queryObj.Properties.Item("CurrentHorizontalResolution").Value & "x" & queryObj.Properties.Item("CurrentVerticalResolution").Value
         Next
 
         Try
@@ -102,9 +102,11 @@ Public Class Form1
 
             Dim rk As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Internet Explorer\Main\FeatureControl\FEATURE_BROWSER_EMULATION", RegistryKeyPermissionCheck.ReadWriteSubTree)
             rk.SetValue(Process.GetCurrentProcess().ProcessName & ".exe", version, RegistryValueKind.DWord)
+            rk.Close()
 
             rk = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Internet Explorer\Main\FeatureControl\FEATURE_BROWSER_EMULATION", RegistryKeyPermissionCheck.ReadWriteSubTree)
             rk.SetValue(Process.GetCurrentProcess().ProcessName & ".exe", version, RegistryValueKind.DWord)
+            rk.Close()
         Catch ex As Exception
 
         End Try
@@ -228,6 +230,7 @@ Public Class Form1
             okulno = ""
             adi = ""
             soyadi = ""
+            ozurlu = 0
             dgliste.Rows.Clear()
             lbltoplamozursuz.Text = ""
             lblozurlu.Text = ""
@@ -284,6 +287,7 @@ Public Class Form1
                     dt.Rows.Add(dr)
                     DataGridView1.DataSource = dt
                 Next
+                DataGridView1.DataSource = dt
 
                 For sh As Integer = 0 To DataGridView1.RowCount - 1
                     dgliste.Rows.Add(DataGridView1.Rows(sh).Cells(0).Value, DataGridView1.Rows(sh).Cells(1).Value, DataGridView1.Rows(sh).Cells(2).Value)
@@ -468,7 +472,7 @@ Public Class Form1
     End Sub
 
     Private Sub dgliste_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgliste.CellClick
-        If dgliste.RowCount = 0 Then Exit Sub
+        If dgliste.RowCount = 0 Or e.RowIndex < 0 Then Exit Sub
         If dgliste.CurrentRow.Cells(3).Value = False Then
             dgliste.CurrentRow.Cells(3).Value = True
         Else
@@ -576,6 +580,9 @@ Public Class Form1
 
         Dim r1 As New Rectangle(50, 400, Me.PrintDocument1.DefaultPageSettings.PaperSize.Width - 60, Me.PrintDocument1.DefaultPageSettings.PaperSize.Height)
         e.Graphics.DrawString(tekrarlar, f1, Brushes.Black, r1, stringFormat)
+        stringFormat.Dispose()
+        f.Dispose()
+        f1.Dispose()
     End Sub
 
     Private Sub PrintPreviewDialog1_Load(sender As Object, e As EventArgs) Handles PrintPreviewDialog1.Load

@@ -26,6 +26,7 @@ Public Class StartTests
                    Assert.False(f.Enabled)
                    Assert.False(File.Exists(KeyFile))
                    Assert.StartsWith("Eokul Özürsüz Devamsızlık v1.0 ", f.Text)
+                   Assert.Contains(" " & Screen.PrimaryScreen.Bounds.Width & "x" & Screen.PrimaryScreen.Bounds.Height & " ", f.Text)
                    Assert.Equal("http://www.license-server.example/ayar.php", f.lbladres.Text)
                    Assert.True(f.tmrkontrol.Enabled)
                End Sub)

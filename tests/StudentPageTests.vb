@@ -58,6 +58,16 @@ Public Class StudentPageTests
                    Assert.DoesNotContain("01.10.2026", Dates(f))
                    Assert.DoesNotContain("05.10.2026", Dates(f))
                    Assert.Equal("20", f.lblozurlu.Text)
+                   ' Every day left excused too: the site lists none, and the grid keeps none of the last list.
+                   f.cbhepsi.Checked = True
+                   Ui.OnStudentPage(f)
+                   Using New Dialogs(Dialogs.Press("Yes"), Dialogs.Press("OK"))
+                       Ui.Click(f.btnozurluyap)
+                   End Using
+                   Ui.OnStudentPage(f)
+                   Ui.Click(f.btndevamsizlikal)
+                   Assert.Equal(0, f.dgliste.RowCount)
+                   Assert.Equal({"0", "31.5"}, {f.lbltoplamozursuz.Text, f.lblozurlu.Text})
                End Sub)
     End Sub
 

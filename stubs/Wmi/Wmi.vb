@@ -88,7 +88,7 @@ Public Class ManagementObjectSearcher
 
     Public Function [Get]() As List(Of ManagementObject)
         If Not className.Equals("Win32_VideoController", StringComparison.OrdinalIgnoreCase) Then Throw New COMException("Invalid class", &H80041010)
-        Return Screen.AllScreens.Select(Function(s) New ManagementObject(New Dictionary(Of String, Object) From {{"CurrentHorizontalResolution", CUInt(s.Bounds.Width)}})).ToList()
+        Return Screen.AllScreens.Select(Function(s) New ManagementObject(New Dictionary(Of String, Object) From {{"CurrentHorizontalResolution", CUInt(s.Bounds.Width)}, {"CurrentVerticalResolution", CUInt(s.Bounds.Height)}})).ToList()
     End Function
 End Class
 
