@@ -11,8 +11,10 @@ if [ -n "$need" ]; then
   apt-get update
   DEBIAN_FRONTEND=noninteractive apt-get install -y $need
 fi
-pgrep -x cupsd >/dev/null || cupsd
-until lpstat -r 2>/dev/null | grep -q "is running"; do sleep 0.2; done
+# Started unless the scheduler answers (an exited cupsd left unreaped still matches pgrep); waited for at most 30 s.
+lpstat -r 2>/dev/null | grep -q "is running" || cupsd
+for i in $(seq 150); do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 0.2; done
+lpstat -r | grep -q "is running" || { echo "CUPS did not start" >&2; exit 1; }
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
 lpadmin -d PDF
 dotnet build tests/tests.vbproj
