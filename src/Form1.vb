@@ -208,7 +208,6 @@ Public Class Form1
             Application.DoEvents()
         Loop
         scriptyolla()
-        Dim _filename As String = System.IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath)
         tmrkontrol.Start()
     End Sub
 
@@ -302,8 +301,7 @@ Public Class Form1
                     Application.DoEvents()
                 Loop
                 Dim ozurlu1 As String = ""
-                Dim innerhtml2 = WebBrowser1.Document
-                For Each element As HtmlElement In innerhtml2.GetElementsByTagName("tbody")
+                For Each element As HtmlElement In WebBrowser1.Document.GetElementsByTagName("tbody")
                     If element.Id = "okun3" Then
                         For Each element2 As HtmlElement In element.GetElementsByTagName("tr")
                             For Each abc As HtmlElement In element.GetElementsByTagName("td")
