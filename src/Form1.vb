@@ -304,8 +304,8 @@ Public Class Form1
                 For Each element As HtmlElement In WebBrowser1.Document.GetElementsByTagName("tbody")
                     If element.Id = "okun3" Then
                         For Each element2 As HtmlElement In element.GetElementsByTagName("tr")
-                            For Each abc As HtmlElement In element.GetElementsByTagName("td")
-                                ozurlu1 = abc.InnerText
+                            For Each hucre As HtmlElement In element.GetElementsByTagName("td")
+                                ozurlu1 = hucre.InnerText
                                 Exit For
                             Next
                         Next
@@ -418,9 +418,9 @@ Public Class Form1
                             Application.DoEvents()
                         Loop
 
-                        For Each Link As HtmlElement In WebBrowser1.Document.All("okun1").GetElementsByTagName("select")
-                            If Link.GetAttribute("id") = "ctl00_ContentPlaceHolder1_as_ddl_OzurDurumSecimi" Then
-                                Link.SetAttribute("value", True)
+                        For Each secim As HtmlElement In WebBrowser1.Document.All("okun1").GetElementsByTagName("select")
+                            If secim.GetAttribute("id") = "ctl00_ContentPlaceHolder1_as_ddl_OzurDurumSecimi" Then
+                                secim.SetAttribute("value", True)
                                 Application.DoEvents()
                                 Exit For
                             End If
