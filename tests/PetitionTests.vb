@@ -1,6 +1,6 @@
 Imports System.IO
 
-' Jobs 8 and 9: the petition for the ticked days, its preview and its print on the default printer (cups-pdf).
+' The petition for the ticked days, its preview and its print on the default printer (cups-pdf).
 Public Class PetitionTests
     Private Shared Function Ticked() As Form1
         Dim f = Ui.Listed()

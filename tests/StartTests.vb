@@ -1,6 +1,6 @@
 Imports System.IO
 
-' Jobs 1, 2, 4 and 5: the start, the licence check at start, the licence screen and the school name.
+' The start, the licence check at start, the licence screen and the school name.
 Public Class StartTests
     Private Shared Function Start() As Form1
         Dim f = My.MyProject.Forms.Form1

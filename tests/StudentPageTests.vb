@@ -1,4 +1,4 @@
-' Jobs 6, 7, 10 and 11 on the stand-in school site's student, behind the licence check.
+' Listing, ticking, posting and showing excused days on the stand-in school site's student, behind the licence check.
 Public Class StudentPageTests
     Private Shared Function Dates(f As Form1) As List(Of String)
         Return f.dgliste.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value)).ToList()
