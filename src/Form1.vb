@@ -284,7 +284,6 @@ Public Class Form1
                         dr(j) = Tdler.Item(Indis).InnerText
                     Next
                     dt.Rows.Add(dr)
-                    DataGridView1.DataSource = dt
                 Next
                 DataGridView1.DataSource = dt
 
